@@ -439,7 +439,7 @@ Public Class MainForm
                         Try
                             Directory.CreateDirectory(sXMLFolder)
                         Catch ex As Exception
-                            MessageBox.Show(Me, String.Format(My.Resources.CouldNotCreateXMLAutoImportFolderX0X1X1X2, sXMLFolder, vbCrLf, ex.Message), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                            MessageBox.Show(Me, String.Format(My.Resources.CouldNotCreateXMLAutoImportFolderX0X1X1X2, sXMLFolder, vbCrLf, ex.Message, ex.StackTrace), My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Error)
                             Exit Sub
                         End Try
                     Else

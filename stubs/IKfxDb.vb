@@ -90,6 +90,7 @@ Namespace Kofax.IKfxDb
         ''' Gives Nothing for a NULL.
         ''' </summary>
         Public Function GetFieldValue(ByVal index As Integer) As Object Implements IKfxDataReader.GetFieldValue
+            If Not onRow Then Throw New InvalidOperationException("The reader is past its last row.")
             If reader.IsDBNull(index) Then Return Nothing
             Return reader.GetValue(index)
         End Function

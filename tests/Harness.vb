@@ -1,4 +1,6 @@
 Imports System.IO
+Imports System.Reflection
+Imports System.ComponentModel
 Imports System.Threading
 Imports Microsoft.Win32
 Imports Mono.Data.Sqlite
@@ -12,7 +14,8 @@ Imports KC_Batch_Removal_and_Export_Utility.My
 ''' </summary>
 Friend Module Harness
 
-    Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "kcbr-tests-" & Process.GetCurrentProcess().Id)
+    Private ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "kcbr-tests-" & Diagnostics.Process.GetCurrentProcess().Id)
+    Private BatchesInSql As Boolean
 
     Sub New()
         ' Keeps the stand-in's registry inside the test folder; read once, on first use.
@@ -22,24 +25,30 @@ Friend Module Harness
     ''' <summary>
     ''' A new server folder with an empty catalog, and the program's cached workspace dropped.
     ''' </summary>
-    Function NewServer(ByVal batchesInSql As Boolean) As String
+    Function NewServer(ByVal inSql As Boolean) As String
         Dim server As String = Path.Combine(Root, Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(Path.Combine(server, "Batches"))
         Using key As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Kofax Image Products\Ascent Capture\3.0")
             key.SetValue("ServerPath", server)
-            key.SetValue("BatchesInSQL", If(batchesInSql, "1", "0"))
+            key.SetValue("BatchesInSQL", If(inSql, "1", "0"))
         End Using
+        BatchesInSql = inSql
         If _BatchCatConnection IsNot Nothing Then _BatchCatConnection.Close()
         _BatchCatConnection = Nothing
         _KofaxCaptureWorkspace = Nothing
         _BatchDBFolder = Nothing
         _IsBatchInSQLSet = False
         Dim workspace As New Kofax.KfxDb.KfxWorkspace()
+        File.Copy(Catalog(server), Path.Combine(server, "Empty.db"))
         Return server
     End Function
 
     Function Catalog(ByVal server As String) As String
         Return Path.Combine(server, "BatchCatalog.db")
+    End Function
+
+    Function Hex(ByVal id As Long) As String
+        Return id.ToString("X8")
     End Function
 
     ''' <summary>
@@ -55,20 +64,85 @@ Friend Module Harness
         End Using
     End Sub
 
-    Function Scalar(ByVal database As String, ByVal statement As String) As Object
-        Using conn As New SqliteConnection("Data Source=" & database), cmd As New SqliteCommand(statement, conn)
+    ''' <summary>
+    ''' Inserts one row: table is "Name (Column, ...)", the values in that order.
+    ''' </summary>
+    Sub Insert(ByVal database As String, ByVal table As String, ByVal ParamArray values() As Object)
+        Sql(database, "INSERT INTO " & table & " VALUES (" & String.Join(", ", values.Select(Function(v, i) "@p" & i)) & ");", values)
+    End Sub
+
+    Function Count(ByVal database As String, ByVal query As String) As Long
+        Using conn As New SqliteConnection("Data Source=" & database), cmd As New SqliteCommand(query, conn)
             conn.Open()
-            Return cmd.ExecuteScalar()
+            Return CLng(cmd.ExecuteScalar())
         End Using
     End Function
 
     Sub AddQueue(ByVal server As String, ByVal processID As Long, ByVal name As String, ByVal displayOrder As Long, Optional ByVal adminID As Long = 0)
-        Sql(Catalog(server), "INSERT INTO Processes (ProcessID, Name, DisplayOrder, AdminID, WorkflowAgent) VALUES (@p0, @p1, @p2, @p3, 0);", processID, name, displayOrder, adminID)
+        Insert(Catalog(server), "Processes (ProcessID, Name, DisplayOrder, AdminID, WorkflowAgent)", processID, name, displayOrder, adminID, 0)
     End Sub
 
     Sub AddBatch(ByVal server As String, ByVal id As Long, ByVal name As String, ByVal processID As Long, ByVal state As Long, ByVal className As String)
-        Sql(Catalog(server), "INSERT INTO BatchCatalog (ExternalBatchID, BatchName, ProcessID, State, ClassName, BatchGUID) VALUES (@p0, @p1, @p2, @p3, @p4, @p5);", id, name, processID, state, className, "GUID-" & id)
+        Insert(Catalog(server), "BatchCatalog (ExternalBatchID, BatchName, ProcessID, State, ClassName, BatchGUID)", id, name, processID, state, className, "GUID-" & id)
     End Sub
+
+    ''' <summary>
+    ''' A batch in queue 1 ("Scan"), its rows in the catalog or in its own database, the catalog rows
+    ''' its removal clears, and an image folder with images, OCR and PDF data. Its content: a batch
+    ''' field; folder Box holding folder Envelope, with an index field, holding an unreleased Invoice
+    ''' with an index field, a table of two rows and a page; a released Invoice with a page; a loose
+    ''' page. Returns the database that holds the batch.
+    ''' </summary>
+    Function AddFullBatch(ByVal server As String, ByVal id As Long, ByVal name As String, Optional ByVal releaseOriginalNames As Boolean = True) As String
+        Dim cat As String = Catalog(server)
+        If Count(cat, "SELECT COUNT(*) FROM Processes WHERE ProcessID = 1;") = 0 Then AddQueue(server, 1, "Scan", 1)
+        AddBatch(server, id, name, 1, 2, "Invoices")
+        Insert(cat, "BatchCatCustomStringStorage (ExternalBatchID)", id)
+        Insert(cat, "AutoNumber (Type, BatchID)", 4, id)
+        Insert(cat, "AcisRTransfer (TID)", "GUID-" & id)
+        Insert(cat, "AcisCTransfer (TID)", "GUID-" & id)
+        Insert(cat, "xLock (Type, Name)", "Batch", id.ToString())
+        Dim db As String = cat
+        If Not BatchesInSql Then
+            db = Path.Combine(server, "Batches", Hex(id) & ".mdb")
+            File.Copy(Path.Combine(server, "Empty.db"), db)
+        End If
+        Dim images As String = Path.Combine(server, "Images")
+        Insert(db, "Batch (BatchID, Name, Description, Priority, BatchDefID, ImageDir)", id, name, "March", 5, id, images)
+        Insert(db, "BatchDef (BatchDefID, Name, ReleaseOriginalFileNames)", id, "Invoices", If(releaseOriginalNames, 1, 0))
+        If Count(db, "SELECT COUNT(*) FROM UserFldDef;") = 0 Then
+            Insert(db, "UserFldDef (UserFldDefID, Name, DisplayOrder)", 1, "Region", 1)
+            Insert(db, "FolderDef (FolderDefID, Name)", 1, "Box")
+            Insert(db, "FolderDef (FolderDefID, Name)", 2, "Envelope")
+            Insert(db, "FormDef (FormDefID, Name)", 1, "Invoice")
+            Insert(db, "TableDef (TableDefID, Name)", 1, "Lines")
+            Insert(db, "IndexField (IndexFieldID, Name, TableDefID, DisplayOrder)", 1, "Amount", Nothing, 1)
+            Insert(db, "IndexField (IndexFieldID, Name, TableDefID, DisplayOrder)", 2, "Item", 1, 1)
+            Insert(db, "IndexField (IndexFieldID, Name, TableDefID, DisplayOrder)", 3, "Qty", 1, 2)
+        End If
+        Insert(db, "UserField (UserFieldID, BatchID, UserFldDefID, [Value])", 1, id, 1, "North")
+        Insert(db, "UserFieldLong (UserFieldID, BatchID, ValueExt)", 1, id, "ern")
+        Insert(db, "BatchFolder (FolderID, BatchID, FolderDefID, ParentFolderID, OrderNumber)", 100, id, 1, Nothing, 1)
+        Insert(db, "BatchFolder (FolderID, BatchID, FolderDefID, ParentFolderID, OrderNumber)", 101, id, 2, 100, 1)
+        Insert(db, "BatchDocument (DocID, BatchID, FormDefID, FolderID, Released, OrderNumber)", 200, id, 1, 101, 0, 1)
+        Insert(db, "BatchDocument (DocID, BatchID, FormDefID, FolderID, Released, OrderNumber)", 201, id, 1, Nothing, 1, 2)
+        Insert(db, "BatchPage (PageID, BatchID, DocID, Extension, OriginalFileName, OrderNumber)", 300, id, 200, "TIF", "scan1", 1)
+        Insert(db, "BatchPage (PageID, BatchID, DocID, Extension, OriginalFileName, OrderNumber)", 301, id, 201, "TIF", "scan2", 1)
+        Insert(db, "BatchPage (PageID, BatchID, DocID, Extension, OriginalFileName, OrderNumber)", 302, id, 0, "JPG", "loose", 2)
+        Dim field As String = "BatchField (BatchFieldID, BatchID, IndexFieldID, [Value], RowNumber, FolderID, DocID)"
+        Insert(db, field, 1, id, 1, "7", 0, 101, 0)
+        Insert(db, field, 2, id, 1, "10", 0, 0, 200)
+        Insert(db, "BatchFieldLong (BatchFieldID, BatchID, ValueExt)", 2, id, "0")
+        Insert(db, field, 3, id, 2, "Pen", 0, 0, 200)
+        Insert(db, field, 4, id, 3, "2", 0, 0, 200)
+        Insert(db, field, 5, id, 2, "Ink", 1, 0, 200)
+        Insert(db, field, 6, id, 3, "5", 1, 0, 200)
+        For Each part As String In {"", ".OCR", ".PDF"}
+            Directory.CreateDirectory(Path.Combine(images, Hex(id) & part, "400"))
+            File.WriteAllText(Path.Combine(images, Hex(id) & part, "400", "300" & part), "data of " & id)
+        Next
+        Return db
+    End Function
 
     ''' <summary>
     ''' The main form as the program's start opens it, on this thread's message loop.
@@ -85,5 +159,67 @@ Friend Module Harness
     Sub CloseMainForm()
         MyProject.Forms.MainForm = Nothing
     End Sub
+
+    Sub Tick(ByVal form As MainForm, ByVal ParamArray ids() As Long)
+        For Each item As ListViewItem In form.ListView1.Items
+            If ids.Contains(Long.Parse(item.Text)) Then item.Checked = True
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Ticks the options for backup into backup and, when xml is given, batch XML files into xml.
+    ''' </summary>
+    Sub SetOptions(ByVal form As MainForm, ByVal backup As String, Optional ByVal xml As String = Nothing)
+        form.chkBackupBatchImages.Checked = True
+        form.txtBatchDatabaseFolder.Text = backup
+        form.chkCreateBatchXMLFiles.Checked = xml IsNot Nothing
+        form.txtXMLCreateFolder.Text = xml
+    End Sub
+
+    ''' <summary>
+    ''' Clicks Batch > Process (then Batch > Cancel, if asked), answers the modal windows that come
+    ''' up with answers, in order, and runs the message loop until the run it starts has ended.
+    ''' Returns the messages of the windows it answered.
+    ''' </summary>
+    Function Process(ByVal form As MainForm, ByVal answers() As DialogResult, Optional ByVal thenCancel As Boolean = False) As List(Of String)
+        Dim messages As New List(Of String)
+        Dim pending As New Queue(Of DialogResult)(answers)
+        Dim ended As Boolean = False
+        Dim completed As RunWorkerCompletedEventHandler = Sub(sender, e) ended = True
+        AddHandler form.BackgroundWorker1.RunWorkerCompleted, completed
+        Using timer As New Windows.Forms.Timer With {.Interval = 50}
+            AddHandler timer.Tick,
+                Sub()
+                    For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
+                        If open.Modal AndAlso open.DialogResult = DialogResult.None AndAlso pending.Count > 0 Then
+                            Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                            messages.Add(If(text Is Nothing, open.Text, CStr(text.GetValue(open))))
+                            open.DialogResult = pending.Dequeue()
+                        End If
+                    Next
+                End Sub
+            timer.Start()
+            form.ProcessToolStripMenuItem.PerformClick()
+            If thenCancel Then form.CancelToolStripMenuItem.PerformClick()
+            ' Batch > Process stays off while a run goes on.
+            Dim deadline As Date = Date.Now.AddSeconds(60)
+            While Not form.ProcessToolStripMenuItem.Enabled AndAlso Not ended AndAlso Date.Now < deadline
+                Application.DoEvents()
+                Thread.Sleep(10)
+            End While
+        End Using
+        RemoveHandler form.BackgroundWorker1.RunWorkerCompleted, completed
+        Return messages
+    End Function
+
+    ''' <summary>
+    ''' The text of the program's log file.
+    ''' </summary>
+    Function ReadLog() As String
+        Dim file As String = MyProject.Application.Log.DefaultFileLogWriter.FullLogFileName
+        Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
+            Return reader.ReadToEnd()
+        End Using
+    End Function
 
 End Module

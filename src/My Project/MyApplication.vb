@@ -6,6 +6,17 @@ Namespace My
     ''' </summary>
     Partial Friend Class MyApplication
 
+        Private Shared ReadOnly SharedLog As New Logging.Log
+
+        ''' <summary>
+        ''' One log for every thread's My.Application, so that the log file is opened once.
+        ''' </summary>
+        Public Shadows ReadOnly Property Log As Logging.Log
+            Get
+                Return SharedLog
+            End Get
+        End Property
+
         Public ReadOnly Property KofaxCaptureWorkspace As Kofax.KfxDb.KfxWorkspace
             Get
                 If _KofaxCaptureWorkspace Is Nothing Then _KofaxCaptureWorkspace = New Kofax.KfxDb.KfxWorkspace
