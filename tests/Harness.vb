@@ -157,6 +157,7 @@ Friend Module Harness
     End Function
 
     Sub CloseMainForm()
+        MyProject.Forms.FindAndSelect = Nothing
         MyProject.Forms.MainForm = Nothing
     End Sub
 
@@ -177,39 +178,26 @@ Friend Module Harness
     End Sub
 
     ''' <summary>
-    ''' Clicks Batch > Process (then Batch > Cancel, if asked), answers the modal windows that come
-    ''' up with answers, in order, and runs the message loop until the run it starts has ended.
-    ''' Returns the messages of the windows it answered.
+    ''' Clicks Batch > Process, then does whileRunning, if given, before the run's end can come in;
+    ''' answers the modal windows that come up with answers, in order, and runs the message loop
+    ''' until the run it starts has ended. Returns the messages of the windows it answered.
     ''' </summary>
-    Function Process(ByVal form As MainForm, ByVal answers() As DialogResult, Optional ByVal thenCancel As Boolean = False) As List(Of String)
-        Dim messages As New List(Of String)
-        Dim pending As New Queue(Of DialogResult)(answers)
+    Function Process(ByVal form As MainForm, ByVal answers() As DialogResult, Optional ByVal whileRunning As Action = Nothing) As List(Of String)
         Dim ended As Boolean = False
         Dim completed As RunWorkerCompletedEventHandler = Sub(sender, e) ended = True
         AddHandler form.BackgroundWorker1.RunWorkerCompleted, completed
-        Using timer As New Windows.Forms.Timer With {.Interval = 50}
-            AddHandler timer.Tick,
-                Sub()
-                    For Each open As Form In Application.OpenForms.Cast(Of Form).ToList()
-                        If open.Modal AndAlso open.DialogResult = DialogResult.None AndAlso pending.Count > 0 Then
-                            Dim text As FieldInfo = open.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
-                            messages.Add(If(text Is Nothing, open.Text, CStr(text.GetValue(open))))
-                            open.DialogResult = pending.Dequeue()
-                        End If
-                    Next
-                End Sub
-            timer.Start()
+        Using windows As New ModalAnswers(answers)
             form.ProcessToolStripMenuItem.PerformClick()
-            If thenCancel Then form.CancelToolStripMenuItem.PerformClick()
+            If whileRunning IsNot Nothing Then whileRunning()
             ' Batch > Process stays off while a run goes on.
             Dim deadline As Date = Date.Now.AddSeconds(60)
             While Not form.ProcessToolStripMenuItem.Enabled AndAlso Not ended AndAlso Date.Now < deadline
                 Application.DoEvents()
                 Thread.Sleep(10)
             End While
+            RemoveHandler form.BackgroundWorker1.RunWorkerCompleted, completed
+            Return windows.Messages
         End Using
-        RemoveHandler form.BackgroundWorker1.RunWorkerCompleted, completed
-        Return messages
     End Function
 
     ''' <summary>
@@ -223,3 +211,40 @@ Friend Module Harness
     End Function
 
 End Module
+
+''' <summary>
+''' While it lives, answers the modal windows that come up on this thread's message loop with the
+''' given results, in order, and keeps their messages. Opening lets a test act on a window first.
+''' (A modal window that closes itself from a test is hidden by its answer: under Mono and Xvfb
+''' its Close does not end the dialog.)
+''' </summary>
+Friend Class ModalAnswers
+    Implements IDisposable
+
+    Public ReadOnly Messages As New List(Of String)
+    Public Event Opening(ByVal window As Form)
+    Private ReadOnly Pending As Queue(Of DialogResult)
+    Private WithEvents Timer As New Windows.Forms.Timer With {.Interval = 50}
+
+    Public Sub New(ByVal ParamArray answers() As DialogResult)
+        Pending = New Queue(Of DialogResult)(answers)
+        Timer.Start()
+    End Sub
+
+    Private Sub Timer_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer.Tick
+        For Each window As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If window.Modal AndAlso window.DialogResult = DialogResult.None AndAlso Pending.Count > 0 Then
+                Dim text As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
+                Messages.Add(If(text Is Nothing, window.Text, CStr(text.GetValue(window))))
+                RaiseEvent Opening(window)
+                Dim answer As DialogResult = Pending.Dequeue()
+                If window.Visible Then window.DialogResult = answer
+            End If
+        Next
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Timer.Dispose()
+    End Sub
+
+End Class

@@ -203,7 +203,7 @@ Public Class ProcessTests
         Try
             SetOptions(form, Path.Combine(Work, "backup"))
             Tick(form, 26, 27, 28)
-            Process(form, {DialogResult.Yes}, thenCancel:=True)
+            Process(form, {DialogResult.Yes}, Sub() form.CancelToolStripMenuItem.PerformClick())
             Assert.Equal(Texts.OperationAborted, form.ToolStripStatusLabel1.Text)
             Assert.Equal({"27", "28"}, form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
         Finally
