@@ -6,7 +6,7 @@
 set -e
 root=$(cd "$(dirname "$0")/.." && pwd)
 exe=$root/src/bin/Debug/net48/KCBatchRemovalandExportUtility.exe
-[ -f "$exe" ] || dotnet build "$root/src" -nologo -v q
+dotnet build "$root/src" -nologo -v q >/dev/null
 export MONO_REGISTRY_PATH=${MONO_REGISTRY_PATH:-$root/.run/registry}
 export SERVER_PATH=${SERVER_PATH:-$root/.run/server} BATCHES_IN_SQL=${BATCHES_IN_SQL:-1}
 mkdir -p "$SERVER_PATH/Batches"
