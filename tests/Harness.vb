@@ -214,9 +214,8 @@ End Module
 
 ''' <summary>
 ''' While it lives, answers the modal windows that come up on this thread's message loop with the
-''' given results, in order, and keeps their messages. Opening lets a test act on a window first.
-''' (A modal window that closes itself from a test is hidden by its answer: under Mono and Xvfb
-''' its Close does not end the dialog.)
+''' given results, in order, and keeps their messages. Opening lets a test look at a window before
+''' it is answered.
 ''' </summary>
 Friend Class ModalAnswers
     Implements IDisposable
@@ -237,8 +236,7 @@ Friend Class ModalAnswers
                 Dim text As FieldInfo = window.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
                 Messages.Add(If(text Is Nothing, window.Text, CStr(text.GetValue(window))))
                 RaiseEvent Opening(window)
-                Dim answer As DialogResult = Pending.Dequeue()
-                If window.Visible Then window.DialogResult = answer
+                window.DialogResult = Pending.Dequeue()
             End If
         Next
     End Sub
