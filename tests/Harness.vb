@@ -201,12 +201,22 @@ Friend Module Harness
     End Function
 
     ''' <summary>
-    ''' The text of the program's log file.
+    ''' The length of the program's log file, its buffer flushed: where the next entries start.
     ''' </summary>
-    Function ReadLog() As String
-        Dim file As String = MyProject.Application.Log.DefaultFileLogWriter.FullLogFileName
-        Using reader As New StreamReader(New FileStream(file, FileMode.Open, FileAccess.Read, FileShare.ReadWrite))
-            Return reader.ReadToEnd()
+    Function LogEnd() As Long
+        Dim writer As Logging.FileLogTraceListener = MyProject.Application.Log.DefaultFileLogWriter
+        writer.Flush()
+        Return If(File.Exists(writer.FullLogFileName), New FileInfo(writer.FullLogFileName).Length, 0)
+    End Function
+
+    ''' <summary>
+    ''' The text of the program's log file from start on, its buffer flushed.
+    ''' </summary>
+    Function ReadLog(ByVal start As Long) As String
+        LogEnd()
+        Using stream As New FileStream(MyProject.Application.Log.DefaultFileLogWriter.FullLogFileName, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            stream.Seek(start, SeekOrigin.Begin)
+            Return New StreamReader(stream).ReadToEnd()
         End Using
     End Function
 
