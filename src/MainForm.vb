@@ -289,7 +289,7 @@ Public Class MainForm
                 ' This includes an OverflowException at the lock call for an ID above
                 ' Integer.MaxValue.
                 My.Application.Log.WriteException(ex)
-                My.Application.Log.WriteEntry(My.Resources.BatchX0CouldNotBeDeletedNormallyPerforming, Diagnostics.TraceEventType.Information)
+                My.Application.Log.WriteEntry(String.Format(My.Resources.BatchX0CouldNotBeDeletedNormallyPerforming, id), Diagnostics.TraceEventType.Information)
 
                 Try
 

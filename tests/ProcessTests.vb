@@ -187,6 +187,7 @@ Public Class ProcessTests
             Assert.Equal({"27", "28"}, form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
             Dim log As String = ReadLog(start)
             Assert.Contains(String.Format(Texts.BatchIDX0BatchProcessCompleted, "1A"), log)
+            Assert.Contains(String.Format(Texts.BatchX0CouldNotBeDeletedNormallyPerforming, 26), log)
             Assert.Contains(String.Format(Texts.BatchIDX0BatchBackupExportFailedBatchPrese, "1B"), log)
             Assert.Contains(String.Format(Texts.BatchIDX0BatchBackupExportFailedBatchPrese, "1C"), log)
         Finally
