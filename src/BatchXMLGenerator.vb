@@ -346,10 +346,10 @@ Module BatchXMLGenerator
 
                         ' OriginalFileName is written only when the batch class releases original
                         ' names and the stored name is non-empty. The page's stored extension is
-                        ' appended to it.
+                        ' appended to it, or ".TIF" when it has none.
                         If Not ("" & Page.OriginalFileName).Length = 0 Then
                             Dim sOrigFileName As String = "" & Page.OriginalFileName
-                            If sOrigFileName.Length > 0 Then
+                            If ("" & Page.Extension).Length > 0 Then
                                 sOrigFileName = sOrigFileName & "." & Page.Extension
                             Else
                                 sOrigFileName = sOrigFileName & ".TIF"

@@ -2,6 +2,10 @@ Imports Kofax.KfxDb
 
 Public Class FindAndSelect
 
+    ' Kept so that FormClosed removes the same handlers that Load adds.
+    Private ReadOnly ReloadOptionsHandler As MainForm.UpdatedBatchListEventHandler = AddressOf ReloadOptions
+    Private ReadOnly EnabledControlsHandler As MainForm.EnabledControlsEventHandler = AddressOf EnabledControls
+
 #Region "Private Methods and Functions"
 
     ''' <summary>
@@ -97,8 +101,13 @@ Public Class FindAndSelect
         ReloadOptions()
 
         ' Keeps the lists and the enabled state in step with MainForm while this form is open.
-        AddHandler MainForm.UpdatedBatchList, AddressOf Me.ReloadOptions
-        AddHandler MainForm.EnabledControls, AddressOf Me.EnabledControls
+        AddHandler MainForm.UpdatedBatchList, ReloadOptionsHandler
+        AddHandler MainForm.EnabledControls, EnabledControlsHandler
+    End Sub
+
+    Private Sub FindAndSelect_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        RemoveHandler MainForm.UpdatedBatchList, ReloadOptionsHandler
+        RemoveHandler MainForm.EnabledControls, EnabledControlsHandler
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click

@@ -186,7 +186,7 @@ Public Class MainForm
                                          ByVal id As Long) As String
 
         Using New DisposableTrace()
-            ' The result stays "" on any failure, and errors are logged but never thrown.
+            ' Failures are logged and thrown on, so the caller keeps the batch.
             GetBatchImageFolder = ""
             Try
                 Dim reader As IKfxDataReader
@@ -195,6 +195,7 @@ Public Class MainForm
                     GetBatchImageFolder = "" & reader.GetFieldValue(0)
                 Catch ex As Exception
                     My.Application.Log.WriteException(ex)
+                    Throw
                 Finally
                     reader.CloseReader()
                 End Try
@@ -202,6 +203,7 @@ Public Class MainForm
             Catch ex As Exception
                 My.Application.Log.WriteException(ex)
                 GetBatchImageFolder = ""
+                Throw
             End Try
             Return GetBatchImageFolder
         End Using
@@ -529,9 +531,6 @@ Public Class MainForm
                         If My.Application.IsBatchInSQL Then
                             'Connect to KCN and get image directory    
                             Try
-                                ' GetBatchImageFolder logs and returns "" instead of throwing, so
-                                ' this Catch seldom fires. An empty folder makes the existence
-                                ' checks below resolve relative to the working directory.
                                 sBatchImagesFolder = GetBatchImageFolder(My.Application.BatchCatConnection, batchID)
                             Catch
                                 bHadAnError = True

@@ -8,10 +8,10 @@ Public NotInheritable Class SplashScreen
     ("SOFTWARE\Kofax Image Products\Ascent Capture\3.0", False)
 
 
-            ' Joining with "" turns a missing CurrentVersion value into an empty string. Matching
-            ' is exact, so any value not listed, such as "10.1", matches no case and leaves the
-            ' form on its plain white background.
-            Select Case "" & versionKey.GetValue("CurrentVersion")
+            ' Joining with "" turns a missing key or CurrentVersion value into an empty string.
+            ' Matching is exact, so any value not listed, such as "10.1", matches no case and
+            ' leaves the form on its plain white background.
+            Select Case "" & versionKey?.GetValue("CurrentVersion")
                 Case "8.0"
                     Me.BackgroundImage = My.Resources.Splash_kc8
                 Case "9.0", "9.0.1"

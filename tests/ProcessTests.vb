@@ -158,6 +158,12 @@ Public Class ProcessTests
             Assert.Equal({0L, 0, 0, 0, 0, 0}, rows(26))
             Assert.Equal({1L, 1, 1, 1, 1, 1}, rows(27))
             Assert.Equal({"27"}, form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.Text))
+
+            ' A batch whose image folder can't be read is reported and kept.
+            Sql(Catalog(server), "DELETE FROM Batch WHERE BatchID = @p0;", 27)
+            Tick(form, 27)
+            Assert.StartsWith("Exceptions encountered while processing", Process(form, {DialogResult.OK}).Single())
+            Assert.Equal(1, rows(27)(0))
         Finally
             CloseMainForm()
         End Try

@@ -92,7 +92,8 @@ Public Class SelectionTests
         Dim form As MainForm = OpenMainForm()
         Try
             form.FilterToolStripMenuItem.PerformClick()
-            MyProject.Forms.FindAndSelect.Close()
+            Dim closed As FindAndSelect = MyProject.Forms.FindAndSelect
+            closed.Close()
             form.FilterToolStripMenuItem.PerformClick()
             Dim finder As FindAndSelect = MyProject.Forms.FindAndSelect
             Assert.Equal({"", "Scan", "Validation"}, finder.cboQueue.Items.Cast(Of String))
@@ -104,6 +105,7 @@ Public Class SelectionTests
             form.RefreshToolStripMenuItem.PerformClick()
             Assert.Equal({"", "Scan", "Validation", "Release"}, finder.cboQueue.Items.Cast(Of String))
             Assert.Equal({"", "Invoices", "Orders", "Forms"}, finder.cboBatchClass.Items.Cast(Of String))
+            Assert.DoesNotContain("Release", closed.cboQueue.Items.Cast(Of String))
 
             Tick(form, 31)
             Process(form, {},
