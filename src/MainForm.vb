@@ -193,16 +193,12 @@ Public Class MainForm
                 reader = conn.GetDataReader("SELECT ImageDir FROM Batch WHERE BatchID=" & id.ToString() & ";")
                 Try
                     GetBatchImageFolder = "" & reader.GetFieldValue(0)
-                Catch ex As Exception
-                    My.Application.Log.WriteException(ex)
-                    Throw
                 Finally
                     reader.CloseReader()
                 End Try
                 reader = Nothing
             Catch ex As Exception
                 My.Application.Log.WriteException(ex)
-                GetBatchImageFolder = ""
                 Throw
             End Try
             Return GetBatchImageFolder
