@@ -257,7 +257,7 @@ Module BatchXMLGenerator
 
             ' The batch folder name is the batch ID in upper-case hex, padded to 8 digits, so
             ' batch 26 becomes "0000001A" under sBackupToFolder.
-            sTemp = IO.Path.Combine(sBackupToFolder, CurrentBatchID.ToString("X").PadLeft(8, CType("0", Char)))
+            sTemp = IO.Path.Combine(sBackupToFolder, CurrentBatchID.ToString("X").PadLeft(8, "0"c))
             ' Pages are grouped in folders of 200 by the next multiple of 200 strictly above the
             ' PageID. For example, PageID 1234 gives 1234 + 200 - 34 = 1400, PageID 199 gives 200,
             ' and PageID 400 gives 600, not 400.
@@ -448,7 +448,7 @@ Module BatchXMLGenerator
             Dim tRowsElement As XmlElement = Nothing
             Dim tRowElement As XmlElement = Nothing
             Dim tIndexElement As XmlElement = Nothing
-            Dim sTemp As String = ""
+            Dim sTableName As String = ""
             ' The -1 sentinel makes the first matching cell always open a TableRow. Resetting it
             ' for each new table makes row 0 of the next table start its own row even when the
             ' previous table also ended on row 0.
@@ -462,16 +462,16 @@ Module BatchXMLGenerator
                     ' Rows of one table must arrive together, as the ORDER BY in ReadTableFields
                     ' arranges. If another table's rows come between them, a second Table element
                     ' with the same name is written.
-                    If Not trow.TableName = sTemp Then
+                    If Not trow.TableName = sTableName Then
                         DisposableTrace.WriteEntry("New Table")
                         'we found a new table
                         tTableElement = oXMLDoc.CreateElement("Table")
                         tRowsElement = oXMLDoc.CreateElement("TableRows")
                         tElement.AppendChild(tTableElement)
                         tTableElement.AppendChild(tRowsElement)
-                        sTemp = trow.TableName
+                        sTableName = trow.TableName
                         lRowNum = -1
-                        tTableElement.SetAttribute("Name", sTemp)
+                        tTableElement.SetAttribute("Name", sTableName)
                     End If
 
                     ' The IndexFields element created for a new row is reused for the rest of that
@@ -493,7 +493,7 @@ Module BatchXMLGenerator
                     tIndexElement.AppendChild(RowFieldEle)
                 End If
             Next
-            DisposableTrace.WriteEntry("Table XML: " & tElement.OuterXml.ToString())
+            DisposableTrace.WriteEntry("Table XML: " & tElement.OuterXml)
 
             Return tElement
         End Using
@@ -648,8 +648,6 @@ Module BatchXMLGenerator
     Private Function GetDocumentsElement(Optional ByVal FolderID As Long = 0) As XmlElement
 
         Using mTrace As New DisposableTrace
-            Dim docXRef As New List(Of DocumentElementClass)
-
             Dim DocumentsElement As XmlElement = oXMLDoc.CreateElement("Documents")
 
             For Each doc As XPDocument In Documents
