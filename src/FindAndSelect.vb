@@ -111,21 +111,21 @@ Public Class FindAndSelect
     End Sub
 
     Private Sub btnFind_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnFind.Click
-        Dim bOuterClear As Boolean = False
+        Dim bClearSelection As Boolean = False
         ' Yes unticks everything first, No adds matches to the current ticks, and Cancel leaves
         ' the list alone. No is the default button.
         Select Case MessageBox.Show(Me, My.Resources.ClearCurrentSelection, My.Resources.FindAndSelect, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2)
             Case DialogResult.Yes
-                bOuterClear = True
+                bClearSelection = True
             Case DialogResult.No
-                bOuterClear = False
+                bClearSelection = False
             Case DialogResult.Cancel
                 Return
         End Select
 
         With MainForm
             For Each lvi As ListViewItem In .ListView1.Items
-                If bOuterClear Then
+                If bClearSelection Then
                     lvi.Checked = False
                 End If
 
